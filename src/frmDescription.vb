@@ -55,11 +55,11 @@ Public Class frmDescription
                 ' Add Description to the database
 
                 ' Concatenate the prefix and suffix to get the new item number
-                strNewItemNumber = CStr(ConfigurationManager.AppSettings("ItemNoPrefix")) & CStr(ConfigurationManager.AppSettings("ItemNoSuffix"))
+                strNewItemNumber = CStr(ConfigurationManager.AppSettings("ItemNoPrefix")) & ReadAppSetting("ItemNoSuffix")
                 ' The new code is the prefix text followed by the suffix, e.g. prefix "IT" and
                 ' suffix "7" give "IT7"; the suffix then becomes 8 for the next insert. A suffix
                 ' that is not numeric throws here, before anything is inserted.
-                intItemNoSuffix = CInt(ConfigurationManager.AppSettings("ItemNoSuffix"))
+                intItemNoSuffix = CInt(ReadAppSetting("ItemNoSuffix"))
 
                 strInsertQuery = "INSERT INTO Description (DescriptionDescription,DescriptionCode)" & " VALUES ('" & txtDescription.Text.Trim().Replace("'", "''") & "','" & strNewItemNumber.Replace("'", "''") & "')"
 
@@ -69,7 +69,7 @@ Public Class frmDescription
                 intItemNoSuffix = intItemNoSuffix + 1
 
                 ' Update the Item Nummber in the App Config file
-                ConfigurationManager.AppSettings.Set("ItemNoSuffix", CStr(intItemNoSuffix))
+                WriteAppSetting("ItemNoSuffix", CStr(intItemNoSuffix))
             Else
                 'Update existing record
 

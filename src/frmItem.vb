@@ -106,9 +106,9 @@ Public Class frmItem
         Dim itemBarcode As String = Me.txtBarcode.Text
         Dim itemCertificateNo As String = Me.txtCertificateNo.Text
         Dim itemCertExpiryDate As String
-        ' SelectedValue is late bound here. btnSave_Click has already confirmed that a description
+        ' SelectedValue is the description's Integer code. btnSave_Click has already confirmed that a description
         ' is selected before this runs.
-        Dim itemDescriptionCode As String = Me.cboDescription.SelectedValue.trim
+        Dim itemDescriptionCode As String = CStr(Me.cboDescription.SelectedValue).Trim
         Dim itemIsOutOfService As Boolean
         Dim itemLastTaggedCode As String
         Dim itemIsRepaired As Boolean
@@ -138,7 +138,7 @@ Public Class frmItem
         itemsql = "Select * from Item where ItemBarcode = '" & itemBarcode.Replace("'", "''") & "'"
 
         ' Used only on the insert path. Prefix "A" and suffix "7" give item number "A7".
-        itemNo = ConfigurationManager.AppSettings("ItemNoPrefix") & ConfigurationManager.AppSettings("ItemNoSuffix")
+        itemNo = ConfigurationManager.AppSettings("ItemNoPrefix") & ReadAppSetting("ItemNoSuffix")
         Try
             ' Lookup errors are swallowed, which leaves item as Nothing, so a failed lookup falls
             ' through to the insert path.
@@ -164,9 +164,9 @@ Public Class frmItem
                                     itemBarcode, itemSerialNo, itemIsRepaired, itemIsOutOfService, itemInitials, itemCertExpiryDate)
             ' Runs whether or not the insert succeeded. CInt throws if the suffix setting is not
             ' numeric. Suffix "7" becomes "8".
-            Dim ItemNoSuff As Integer = CInt(ConfigurationManager.AppSettings("ItemNoSuffix"))
+            Dim ItemNoSuff As Integer = CInt(ReadAppSetting("ItemNoSuffix"))
             ItemNoSuff += 1
-            ConfigurationManager.AppSettings("ItemNoSuffix") = CStr(ItemNoSuff)
+            WriteAppSetting("ItemNoSuffix", CStr(ItemNoSuff))
 
         End If
 
@@ -221,7 +221,7 @@ Public Class frmItem
         Me.txtLength.Text = "0"
         Me.txtBarcode.Text = ""
         Me.txtCertificateNo.Text = ""
-        Me.cboDescription.SelectedValue = -1
+        Me.cboDescription.SelectedIndex = -1
         Me.txtLegs.Text = "0"
         Me.ckbOutOfService.Checked = False
         Me.cboLocation.SelectedIndex = -1

@@ -26,10 +26,10 @@ Public Class frmLocation
             ' otherwise the existing row is updated.
             If strID Is Nothing Then
                 ' The code is the prefix followed by the current suffix, e.g. LOC and 7 give LOC7.
-                Dim strItemNoPrefix As String = System.Configuration.ConfigurationManager.AppSettings("ItemNoPrefix") & System.Configuration.ConfigurationManager.AppSettings("ItemNoSuffix")
+                Dim strItemNoPrefix As String = System.Configuration.ConfigurationManager.AppSettings("ItemNoPrefix") & ReadAppSetting("ItemNoSuffix")
                 ' A non-numeric suffix setting throws here, before any insert, and the save error
                 ' is shown.
-                Dim strItemNoSuffix As Integer = CInt(System.Configuration.ConfigurationManager.AppSettings("ItemNoSuffix"))
+                Dim strItemNoSuffix As Integer = CInt(ReadAppSetting("ItemNoSuffix"))
 
                 strInsertQuery = "INSERT INTO Location (LocationDescription,LocationCode) VALUES ('" & Me.txtLocation.Text.Trim.Replace("'", "''") & "','" & strItemNoPrefix & "')"
 
@@ -37,7 +37,7 @@ Public Class frmLocation
                 ' Raised only after the insert returns, so a failed insert does not use up a
                 ' suffix.
                 strItemNoSuffix = strItemNoSuffix + 1
-                System.Configuration.ConfigurationManager.AppSettings("ItemNoSuffix") = CStr(strItemNoSuffix)
+                WriteAppSetting("ItemNoSuffix", CStr(strItemNoSuffix))
             Else
                 Dim strUpdateQuery As String
 

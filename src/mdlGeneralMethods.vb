@@ -168,7 +168,7 @@ Module mdlGeneralMethods
     '* This sub routine is used to execute SQL statements that do not return a recordset from 
     '* the database.  For example, insert, update and delete statements. 
     '******************************************************************************************** 
-    Sub executeNonQuery(ByRef sqlceConn As SqlCeConnection, ByVal strSql As String)
+    Private Sub executeNonQuery(ByRef sqlceConn As SqlCeConnection, ByVal strSql As String)
 
         Dim sqlceCmd As SqlCeCommand = Nothing
 
@@ -218,7 +218,7 @@ Module mdlGeneralMethods
     '********************************************************************************************
     '* This function runs a query and returns its result set in a dataset. 
     '********************************************************************************************
-    Public Function returnDataset(ByRef sqlCeConn As SqlCeConnection, ByVal strSql As String) As DataSet
+    Private Function returnDataset(ByRef sqlCeConn As SqlCeConnection, ByVal strSql As String) As DataSet
         Dim dsDataSet As DataSet = New DataSet("Table")
 
         Try
@@ -387,6 +387,26 @@ Module mdlGeneralMethods
             Return False
         End Try
         Return True
+    End Function
+
+    '********************************************************************************************
+    '* Reads and writes a key of appSettings in the program's own .config file, which
+    '* ConfigurationManager.AppSettings only reads.
+    '********************************************************************************************
+    Function ReadAppSetting(ByVal strKey As String) As String
+        Return OpenAppConfig().AppSettings.Settings(strKey).Value
+    End Function
+
+    Sub WriteAppSetting(ByVal strKey As String, ByVal strValue As String)
+        Dim objConfig As Configuration = OpenAppConfig()
+        objConfig.AppSettings.Settings(strKey).Value = strValue
+        objConfig.Save()
+    End Sub
+
+    Private Function OpenAppConfig() As Configuration
+        Dim objMap As New ExeConfigurationFileMap
+        objMap.ExeConfigFilename = AppDomain.CurrentDomain.SetupInformation.ConfigurationFile
+        Return ConfigurationManager.OpenMappedExeConfiguration(objMap, ConfigurationUserLevel.None)
     End Function
 
 End Module

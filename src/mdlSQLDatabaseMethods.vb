@@ -31,14 +31,19 @@ Module mdlSQLDatabaseMethods
             ExecuteTableCreation(strSQL)
             ' This and the following CREATE TABLE statements go through strConnectionString. That
             ' setting must name the new database, or the tables land in another one.
-            strSQL = "CREATE TABLE [dbo].[Item]([ItemID] [int] NOT NULL,[ItemNo] [nvarchar](20) COLLATE Latin1_General_CI_AS NULL,[ItemDescriptionCode] [int] NULL,[ItemSize] [nvarchar](20) COLLATE Latin1_General_CI_AS NULL,[ItemLength] [nvarchar](20) COLLATE Latin1_General_CI_AS NULL,[ItemNoOfLegs] [nvarchar](2) COLLATE Latin1_General_CI_AS NULL,[ItemWWL] [nvarchar](5) COLLATE Latin1_General_CI_AS NULL,[ItemLocationCode] [int] NOT NULL,[ItemCertificateNo] [nvarchar](20) COLLATE Latin1_General_CI_AS NULL,[ItemLastTaggedCode] [nvarchar](20) NOT NULL,[ItemisRepaired] [bit] NULL,[ItemisOutOfService] [bit] NULL,[ItemInitials] [nvarchar](20) COLLATE Latin1_General_CI_AS NULL,[ItemBarcode] [nvarchar](20) COLLATE Latin1_General_CI_AS NULL) "
+            strSQL = "CREATE TABLE [dbo].[Item]([ItemID] [int] IDENTITY(1,1) NOT NULL,[ItemNo] [nvarchar](20) COLLATE Latin1_General_CI_AS NULL,[ItemDescriptionCode] [int] NULL,[ItemSize] [nvarchar](20) COLLATE Latin1_General_CI_AS NULL,[ItemLength] [nvarchar](20) COLLATE Latin1_General_CI_AS NULL,[ItemNoOfLegs] [nvarchar](2) COLLATE Latin1_General_CI_AS NULL,[ItemWWL] [nvarchar](5) COLLATE Latin1_General_CI_AS NULL,[ItemLocationCode] [int] NOT NULL,[ItemCertificateNo] [nvarchar](20) COLLATE Latin1_General_CI_AS NULL,[ItemLastTaggedCode] [int] NOT NULL,[ItemisRepaired] [bit] NULL,[ItemisOutOfService] [bit] NULL,[ItemInitials] [nvarchar](20) COLLATE Latin1_General_CI_AS NULL,[ItemBarcode] [nvarchar](20) COLLATE Latin1_General_CI_AS NULL,[ItemSerialNo] [nvarchar](20) COLLATE Latin1_General_CI_AS NULL,[ItemLastScanned] [nvarchar](20) COLLATE Latin1_General_CI_AS NULL) "
             ExecuteNonQuery(strSQL)
-            strSQL = "CREATE TABLE [dbo].[Location]([LocationID] [int] NOT NULL,[LocationCode] [int] NOT NULL,[LocationDescription] [nvarchar](50) COLLATE Latin1_General_CI_AS NOT NULL,)"
+            strSQL = "CREATE TABLE [dbo].[Location]([LocationID] [int] IDENTITY(1,1) NOT NULL,[LocationCode] [int] NOT NULL,[LocationDescription] [nvarchar](50) COLLATE Latin1_General_CI_AS NOT NULL,)"
             ExecuteNonQuery(strSQL)
-            strSQL = "CREATE TABLE [dbo].[Description]([DescriptionID] [int] NOT NULL,[DescriptionCode] [int] NOT NULL,[DescriptionDescription] [nvarchar](50) COLLATE Latin1_General_CI_AS NOT NULL,)"
+            strSQL = "CREATE TABLE [dbo].[Description]([DescriptionID] [int] IDENTITY(1,1) NOT NULL,[DescriptionCode] [int] NOT NULL,[DescriptionDescription] [nvarchar](50) COLLATE Latin1_General_CI_AS NOT NULL,)"
             ExecuteNonQuery(strSQL)
-            strSQL = "CREATE TABLE [dbo].[LastTagged]([LastTaggedID] [int] NOT NULL,[LastTaggedCode] [int] NOT NULL,[LastTaggedDescription] [nvarchar](50) COLLATE Latin1_General_CI_AS NOT NULL,)"
+            strSQL = "CREATE TABLE [dbo].[LastTagged]([LastTaggedID] [int] IDENTITY(1,1) NOT NULL,[LastTaggedCode] [int] NOT NULL,[LastTaggedDescription] [nvarchar](50) COLLATE Latin1_General_CI_AS NOT NULL,)"
             ExecuteNonQuery(strSQL)
+            ' The four quarters that items are tagged in.
+            For intQuarter As Integer = 1 To 4
+                ExecuteParameterizedNonQuery("INSERT INTO LastTagged (LastTaggedCode,LastTaggedDescription) VALUES (@LastTaggedCode,@LastTaggedDescription)", _
+                    CreateParameter("@LastTaggedCode", intQuarter), CreateParameter("@LastTaggedDescription", "Quarter " & intQuarter))
+            Next
             Return True
         Catch ex As Exception
             Return False

@@ -106,8 +106,8 @@ Public Class frmItem
         Dim itemBarcode As String = Me.txtBarcode.Text
         Dim itemCertificateNo As String = Me.txtCertificateNo.Text
         Dim itemCertExpiryDate As String
-        ' SelectedValue is the description's Integer code. btnSave_Click has already confirmed that a description
-        ' is selected before this runs.
+        ' SelectedValue is the description's Integer code. btnSave_Click has already confirmed that a
+        ' description is selected before this runs.
         Dim itemDescriptionCode As String = CStr(Me.cboDescription.SelectedValue).Trim
         Dim itemIsOutOfService As Boolean
         Dim itemLastTaggedCode As String

@@ -32,7 +32,7 @@ Public Class frmAttacheRecords
                 SQLCEExecuteNonQuery("DELETE FROM Item")
                 ProgressBar1.Value = 10
                 lblPercentage.Text = "10%"
-                Call FillMobileDevice()
+                If Not FillMobileDevice() Then Throw New Exception("Mobile Device Database Has Not Been Updated")
                 ProgressBar1.Value = 100
                 lblPercentage.Text = "100%"
                 MessageBox.Show("Mobile Device Database Has Successfully Been Updated", "Successful Update", MessageBoxButtons.OK, MessageBoxIcon.Information)
@@ -70,7 +70,7 @@ Public Class frmAttacheRecords
             lblPercentage.Text = "60%"
             mySelectQuery = "Select LocationCode, LocationDescription from Location"
             tempDataSet = ReturnDataset(mySelectQuery, "Location")
-            InsertLocationMobile(tempDataSet)
+            If Not InsertLocationMobile(tempDataSet) Then Return False
             ProgressBar1.Value = 70
             lblPercentage.Text = "70%"
             System.Windows.Forms.Application.DoEvents()
@@ -78,7 +78,7 @@ Public Class frmAttacheRecords
 
             mySelectQuery = "Select DescriptionCode, DescriptionDescription from Description"
             tempDataSet = ReturnDataset(mySelectQuery, "Description")
-            InsertDescriptionMobile(tempDataSet)
+            If Not InsertDescriptionMobile(tempDataSet) Then Return False
             ProgressBar1.Value = 90
             lblPercentage.Text = "90%"
             System.Windows.Forms.Application.DoEvents()

@@ -45,8 +45,9 @@ Public Class frmDescription
         Dim strUpdateQuery As String
 
         Try
-            ' Query the database to retrieve any records
-            strSelectQuery = "SELECT DescriptionCode FROM Description" & " WHERE DescriptionDescription = '" & txtDescription.Text.Trim().Replace("'", "''") & "'"
+            ' Query the database to retrieve any records: the description picked in the grid, so
+            ' that a changed text renames it, or else the text typed.
+            strSelectQuery = "SELECT DescriptionCode FROM Description" & " WHERE DescriptionDescription = '" & If(strDescription, txtDescription.Text).Trim().Replace("'", "''") & "'"
 
             oDBReader = ExecuteReader(strSelectQuery)
             ' A Nothing result means no row has this text, so a new row is added; otherwise the
@@ -113,6 +114,7 @@ Public Class frmDescription
             End If
             populateDataGrid()
         Catch ex As Exception
+            MessageBox.Show("Error Deleting Description.")
         End Try
     End Sub
 

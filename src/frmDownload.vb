@@ -90,8 +90,9 @@ Public Class frmDownload
             ' table's columns as they stand.
             strSQL = "Select * from Item"
             dsExport = SQLCEReturnDataSet(strSQL, "Item")
-            InsertUpdateItem(dsExport)
+            If Not InsertUpdateItem(dsExport) Then MessageBox.Show("Error Copying Items")
         Catch ex As Exception
+            MessageBox.Show("Error Copying Items")
         End Try
     End Sub
 
@@ -174,12 +175,11 @@ Public Class frmDownload
     Private Sub btnBrowseOutput_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnBrowseOutput.Click
         Dim BrowseForFolder As New FolderBrowserDialog()
 
-        BrowseForFolder.RootFolder = Environment.SpecialFolder.Personal
-        BrowseForFolder.ShowNewFolderButton = True
-
         ' Reset() returns every dialog property to its default, RootFolder and ShowNewFolderButton
         ' included. Any property meant for the shown dialog must be set after this call.
         BrowseForFolder.Reset()
+        BrowseForFolder.RootFolder = Environment.SpecialFolder.Personal
+        BrowseForFolder.ShowNewFolderButton = True
 
 
         ' The path changes only on OK. Cancelling leaves the text box as it was.
@@ -190,15 +190,13 @@ Public Class frmDownload
 
     Private Sub btnDownload_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnDownload.Click
         strExportPath = Me.txtOutput.Text
-        ' An empty output path throws IndexOutOfRangeException here, because Chars(Length - 1)
-        ' becomes Chars(-1), so the download needs a non-empty path.
-        If strExportPath.Chars(strExportPath.Length - 1) <> "\" Then
+        If Not strExportPath.EndsWith("\") Then
             ' With the trailing backslash a file name can be appended straight to strExportPath.
             ' For example, "C:\Out" becomes "C:\Out\".
             strExportPath = strExportPath + "\"
         End If
-        ' Order matters for failure handling. ExportItemsDatabase discards its own exceptions, so
-        ' the run carries on past it. An exception in any later step leaves this handler early, so
+        ' Order matters for failure handling. ExportItemsDatabase shows its own errors, so the run
+        ' carries on past it. An exception in any later step leaves this handler early, so
         ' the device is not reset and no message appears.
         ExportItemsDatabase()
         ExportLocations()

@@ -135,16 +135,15 @@ Public Class frmItem
 
 
         ' Doubling each quote keeps a barcode inside the SQL literal. O'Neil becomes 'O''Neil'.
-        itemsql = "Select * from Item where ItemBarcode = '" & itemBarcode.Replace("'", "''") & "'"
+        itemsql = "Select ItemNo from Item where ItemBarcode = '" & itemBarcode.Replace("'", "''") & "'"
 
         ' Used only on the insert path. Prefix "A" and suffix "7" give item number "A7".
         itemNo = ConfigurationManager.AppSettings("ItemNoPrefix") & ReadAppSetting("ItemNoSuffix")
         Try
-            ' Lookup errors are swallowed, which leaves item as Nothing, so a failed lookup falls
-            ' through to the insert path.
+            ' A failed lookup saves nothing, so that it cannot add a barcode that is already stored.
             item = ExecuteReader(itemsql)
         Catch ex As Exception
-
+            Return False
         End Try
 
         ' Repeats two of the checks in btnSave_Click, so a call without a location or last-tagged
@@ -153,10 +152,9 @@ Public Class frmItem
             success = False
 
         ElseIf Not item Is Nothing Then
-            ' A non-Nothing lookup result means the barcode is already stored. The update keys on
-            ' the hidden item number that btnEdit_Click loaded, not on a new prefix and suffix
-            ' number.
-            itemNo = Me.txtItemNo.Text
+            ' A non-Nothing lookup result is the item number of the stored barcode. The update keys
+            ' on it, not on a new prefix and suffix number.
+            itemNo = CStr(item)
             success = UpdateItem(itemNo, itemDescriptionCode, itemSize, itemLength, itemNoOfLegs, itemWLL, itemLocationCode, itemCertificateNo, itemLastTaggedCode,
                                     itemBarcode, itemSerialNo, itemIsRepaired, itemIsOutOfService, itemInitials, itemCertExpiryDate)
         Else

@@ -19,7 +19,7 @@ Public Class frmLocation
 
             ' Single quotes are doubled so a name like Store's Room is sent as 'Store''s Room' and
             ' stays one SQL literal.
-            strQuery = "SELECT LocationDescription FROM Location WHERE LocationDescription = '" & Me.txtLocation.Text.Trim.Replace("'", "''") & "'"
+            strQuery = "SELECT LocationID FROM Location WHERE LocationDescription = '" & Me.txtLocation.Text.Trim.Replace("'", "''") & "'"
             strID = mdlSQLDatabaseMethods.ExecuteReader(strQuery)
 
             ' Nothing is taken to mean no location has this description, so a new row is inserted;

@@ -17,18 +17,18 @@ Public Class frmReport
     Private Sub btnSave_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnSave.Click
         Dim FolderBrowserDialog1 As New System.Windows.Forms.FolderBrowserDialog
         Dim strFileName As String = ""
+        FolderBrowserDialog1.Reset()
         ' Set the root folder to the user's documents.
         FolderBrowserDialog1.RootFolder = Environment.SpecialFolder.Personal
         ' Allows users to create new folder if true.
         FolderBrowserDialog1.ShowNewFolderButton = True
-        FolderBrowserDialog1.Reset()
         ' Display the FolderBrowserDialog
         If FolderBrowserDialog1.ShowDialog() = Windows.Forms.DialogResult.OK Then
             strFileName = FolderBrowserDialog1.SelectedPath
             ' The name is year and month with no zero padding, so March gives "-3.xls", and every
             ' save in the same month uses the same file name in that folder.
-            ExcelExport(strFileName & "\" & Date.Now.Year.ToString & "-" & Date.Now.Month.ToString & ".xls", dsDataSet)
-            mdlSQLDatabaseMethods.RemoveDisposed()
+            ' Out-of-service items are removed only once the report that lists them is written.
+            If ExcelExport(strFileName & "\" & Date.Now.Year.ToString & "-" & Date.Now.Month.ToString & ".xls", dsDataSet) Then mdlSQLDatabaseMethods.RemoveDisposed()
         End If
 
     End Sub
@@ -53,10 +53,10 @@ Public Class frmReport
             Me.dgItem.DataSource = dsDataSet.Tables(0)
 
         Catch ex As Exception
-            MessageBox.Show("Error Populating Grid")
+            MessageBox.Show("Error Populating Grid : " & ex.Message)
         End Try
     End Sub
-    Sub ExcelExport(ByVal strExportPathAndFileName As String, ByVal dsExport As DataSet)
+    Function ExcelExport(ByVal strExportPathAndFileName As String, ByVal dsExport As DataSet) As Boolean
 
         Try
 
@@ -65,13 +65,13 @@ Public Class frmReport
             Me.UltraGrid2.DataSource = dsExport
 
             Me.UltraGridExcelExporter1.Export(Me.UltraGrid2, strExportPathAndFileName)
-
+            Return True
         Catch ex As Exception
 
             MsgBox("ExcelExportFailed : " & ex.Message)
-
+            Return False
         End Try
 
-    End Sub
+    End Function
 
 End Class

@@ -45,10 +45,12 @@ Module mdlGeneralMethods
         Dim sqlceconnitem
         sqlceconnitem = openSqlCeConnection(ConfigurationManager.AppSettings("SQLCEConnectionString"))
         ' If the device file is missing, the connection comes back unopened. The statement then
-        ' fails inside executeNonQuery, which shows the error, so this Sub never throws for a
-        ' failed statement.
-        executeNonQuery(sqlceconnitem, strQuery)
-        closeSqlCeConnection(sqlceconnitem)
+        ' fails inside executeNonQuery, which shows the error and throws it on to the caller.
+        Try
+            executeNonQuery(sqlceconnitem, strQuery)
+        Finally
+            closeSqlCeConnection(sqlceconnitem)
+        End Try
         ' Pumping messages and yielding briefly keeps the tray icon and any open form responsive
         ' during long insert loops.
         Application.DoEvents()
@@ -177,12 +179,13 @@ Module mdlGeneralMethods
             sqlceCmd = New SqlCeCommand
             sqlceCmd.CommandText = strSql
             sqlceCmd.Connection = sqlceConn
-            ' Errors are shown, not rethrown, so the caller cannot tell that a statement failed.
+            ' Errors are shown, then rethrown, so the caller can tell that a statement failed.
             sqlceCmd.ExecuteNonQuery()
 
         Catch e As Exception
 
             MsgBox("executeNonQuery() : " & e.Message)
+            Throw
 
         End Try
 
@@ -375,9 +378,10 @@ Module mdlGeneralMethods
                     Sqlcommand.CommandText = strSQLQuery
                     Sqlcommand.Connection = tempconn
                     Sqlcommand.ExecuteNonQuery()
-                    closeSqlCeConnection(tempconn)
                 Catch e As Exception
                     MsgBox("executeNonQuery() : " & e.Message)
+                Finally
+                    closeSqlCeConnection(tempconn)
                 End Try
                 ' The 5 ms pause is per row, so 1000 rows add about 5 seconds.
                 System.Threading.Thread.Sleep(5)

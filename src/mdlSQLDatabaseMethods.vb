@@ -50,11 +50,11 @@ Module mdlSQLDatabaseMethods
         End Try
     End Function
     ''' <summary>
-    ''' This connects with an empty Initial Catalog, so it runs against the login's default
-    ''' database. The target database does not exist yet when this runs.
+    ''' The SQLMasterConnectionString setting has an empty Initial Catalog, so this runs against
+    ''' the login's default database. The target database does not exist yet when this runs.
     ''' </summary>
     Private Sub ExecuteTableCreation(ByVal sql As String)
-        Dim strMasterConnectionstring As String = "User ID=sa; Password=<password>;Initial Catalog=;Data Source=localhost;"
+        Dim strMasterConnectionstring As String = ConfigurationManager.AppSettings.Item("SQLMasterConnectionString")
         Try
             cn = New SqlConnection(strMasterConnectionstring)
             cn.Open()
@@ -156,7 +156,7 @@ Module mdlSQLDatabaseMethods
             Throw New Exception(exSql.Message)
         Finally
             ' Clean up my objects
-            cm.Dispose()
+            If cm IsNot Nothing Then cm.Dispose()
             cn.Close()
         End Try
 
@@ -515,7 +515,7 @@ Module mdlSQLDatabaseMethods
 
                 objCheckIfExists = ExecuteParameterizedReader(strCheckIfExists, CreateParameter("@ItemNo", strItemNo))
                 ' No matching ItemNo means insert. A match means update.
-                If objCheckIfExists = Nothing Then
+                If objCheckIfExists Is Nothing Then
                     InsertIntoItem(strItemNo, dtDescriptionCode, dtSize, dtLength, dtNoOfLegs, dtWWL, dtLocationCode, dtCertificate, dtLastTagged, dtBarcode, dtSerialNo, dtIsRepaired, dtIsOutOfService, dtItemInitials, dtLastScannedDate)
                 Else
                     UpdateItem(strItemNo, dtDescriptionCode, dtSize, dtLength, dtNoOfLegs, dtWWL, dtLocationCode, dtCertificate, dtLastTagged, dtBarcode, dtSerialNo, dtIsRepaired, dtIsOutOfService, dtItemInitials, dtLastScannedDate)
@@ -541,9 +541,8 @@ Module mdlSQLDatabaseMethods
                 strCode = CStr(dr.Item("LocationCode"))
                 strDescriptionSearch = "SELECT LocationDescription from Location WHERE LocationDescription = @LocationDescription"
                 objDescriptionExists = ExecuteParameterizedReader(strDescriptionSearch, CreateParameter("@LocationDescription", strDescription))
-                ' With VB =, an empty description also compares equal to Nothing, so an empty
-                ' description takes the insert branch.
-                If objDescriptionExists = Nothing Then
+                ' Is Nothing, not =, so that a stored empty description counts as existing.
+                If objDescriptionExists Is Nothing Then
                     Dim strSQL As String = "INSERT INTO Location (LocationCode,LocationDescription) VALUES (@LocationCode,@LocationDescription)"
                     ' The code is sent as a string. The server converts it to the int column.
                     ExecuteParameterizedNonQuery(strSQL, CreateParameter("@LocationCode", strCode), CreateParameter("@LocationDescription", strDescription))
@@ -568,7 +567,7 @@ Module mdlSQLDatabaseMethods
                 strCode = CStr(dr.Item("DescriptionCode"))
                 strDescriptionSearch = "SELECT DescriptionDescription from Description WHERE DescriptionDescription = @DescriptionDescription"
                 objDescriptionExists = ExecuteParameterizedReader(strDescriptionSearch, CreateParameter("@DescriptionDescription", strDescription))
-                If objDescriptionExists = Nothing Then
+                If objDescriptionExists Is Nothing Then
                     Dim strSQL As String = "INSERT INTO Description (DescriptionCode,DescriptionDescription) VALUES (@DescriptionCode,@DescriptionDescription)"
                     ExecuteParameterizedNonQuery(strSQL, CreateParameter("@DescriptionCode", strCode), CreateParameter("@DescriptionDescription", strDescription))
                 End If

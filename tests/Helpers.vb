@@ -156,8 +156,8 @@ Public Module Helpers
 
     Public Function Device(ByVal strSql As String) As DataTable
         Dim table As New DataTable
-        Using connection As New SqliteConnection("Data Source=" & DeviceDatabase)
-            Dim adapter As New SqliteDataAdapter(strSql, connection)
+        Using connection As New SqliteConnection("Data Source=" & DeviceDatabase), cmd As New SqliteCommand(strSql, connection)
+            Dim adapter As New SqliteDataAdapter(cmd)
             adapter.Fill(table)
         End Using
         Return table

@@ -93,6 +93,9 @@ Public Class JobTests
         Dim row As DataRow = CType(report.dgItem.DataSource, DataTable).Select("Barcode = 'report-in'").Single()
         Assert.Equal({"Loc report", "Quarter 2", "Desc report"}, {row("Location"), row("Quarter"), row("Description")})
         Dim folder As String = Directory.CreateDirectory(Path.Combine(Path.GetTempPath(), Guid.NewGuid().ToString("N"))).FullName
+        ' A report that cannot be written removes nothing.
+        Assert.StartsWith("ExcelExportFailed : ", Answering(Sub() report.btnSave.PerformClick(), strFolder:=Path.Combine(folder, "missing")).Single())
+        Assert.Single(Office("SELECT ItemID FROM Item WHERE ItemBarcode = 'report-out'").Rows)
         Assert.Empty(Answering(Sub() report.btnSave.PerformClick(), strFolder:=folder))
         report.Close()
         Dim barcodes As New List(Of String)
@@ -127,8 +130,13 @@ Public Class JobTests
         Raise(form.dgDescription, "OnClick", EventArgs.Empty)
         Assert.Equal("Shackle", form.txtDescription.Text)
         Assert.Equal(CStr(intSuffix), form.strDescriptionCode)
+        ' Saving the picked description under a new text renames it.
+        form.txtDescription.Text = "Shackle Pin"
+        Assert.Empty(Answering(Sub() form.btnSave.PerformClick()))
+        Assert.Equal({"Hoist", "Shackle Pin"}, Column(Office("SELECT DescriptionDescription FROM Description WHERE DescriptionCode IN (" & intSuffix & "," & intSuffix + 1 & ")"), "DescriptionDescription"))
+        Assert.Equal(intSuffix + 2, Suffix())
         Assert.Empty(Answering(Sub() form.btnDelete.PerformClick()))
-        Assert.Equal({CStr(intSuffix + 1)}, Column(Office("SELECT DescriptionCode FROM Description WHERE DescriptionDescription IN ('Shackle','Hoist')"), "DescriptionCode"))
+        Assert.Equal({CStr(intSuffix + 1)}, Column(Office("SELECT DescriptionCode FROM Description WHERE DescriptionDescription IN ('Shackle','Shackle Pin','Hoist')"), "DescriptionCode"))
         form.txtDescription.Text = "No such description"
         Assert.Equal({"Please select an Item to Delete"}, Answering(Sub() form.btnDelete.PerformClick()))
         form.Close()
@@ -160,6 +168,16 @@ Public Class JobTests
         Assert.Equal({"Item Saved"}, Answering(Sub() form.btnSave.PerformClick()))
         Dim rows As DataTable = Office("SELECT ItemID, ItemSize FROM Item WHERE ItemBarcode = 'item-1'")
         Assert.Equal({saved("ItemID"), "12"}, {rows.Rows.Cast(Of DataRow).Single()("ItemID"), rows.Rows(0)("ItemSize")})
+        ' Another stored barcode saved without Edit updates its own item, not the one edited before.
+        AddItem("I2", "item-2", 9301, False)
+        form.cboLastTagged.SelectedValue = 1
+        form.cboLocation.SelectedValue = 9301
+        form.cboDescription.SelectedValue = 9301
+        form.txtBarcode.Text = "item-2"
+        form.txtSize.Text = "14"
+        Assert.Equal({"Item Saved"}, Answering(Sub() form.btnSave.PerformClick()))
+        rows = Office("SELECT ItemNo, ItemSize FROM Item WHERE ItemBarcode LIKE 'item-%' ORDER BY ItemBarcode")
+        Assert.Equal({CStr(intSuffix), "12", "I2", "14"}, rows.Rows.Cast(Of DataRow).SelectMany(Function(r) r.ItemArray).Select(Function(v) CStr(v)))
         form.Close()
     End Sub
 
@@ -177,6 +195,8 @@ Public Class JobTests
         form.dgLocation.CurrentCell = row.Cells(0)
         Raise(form.dgLocation, "OnCellContentClick", New DataGridViewCellEventArgs(0, row.Index))
         Assert.Equal("Dock", form.txtLocation.Text)
+        ' Saving a location that is already stored keeps it.
+        Assert.Empty(Answering(Sub() form.btnSave.PerformClick()))
         Assert.Empty(Answering(Sub() form.btnDelete.PerformClick()))
         Assert.Equal({"Loft"}, Column(Office("SELECT LocationDescription FROM Location WHERE LocationDescription IN ('Dock','Loft')"), "LocationDescription"))
         form.txtLocation.Text = "Nowhere"
@@ -201,21 +221,39 @@ Public Class JobTests
         Assert.Contains("upload-in", Column(Device("SELECT ItemBarcode FROM Item"), "ItemBarcode"))
         Assert.Equal(Column(Office("SELECT LocationDescription FROM Location"), "LocationDescription"), Column(Device("SELECT LocationDescription FROM Location"), "LocationDescription"))
         Assert.Equal(Column(Office("SELECT DescriptionCode FROM Description"), "DescriptionCode"), Column(Device("SELECT DescriptionCode FROM Description"), "DescriptionCode"))
+        ' A location the device refuses fails the update; a refused description is shown and skipped.
+        MakeDevice("CREATE TRIGGER Refused BEFORE INSERT ON Location BEGIN SELECT RAISE(FAIL, 'refused'); END")
+        form = New frmAttacheRecords
+        form.Show()
+        texts = Answering(Sub() form.btnUpdate.PerformClick(), DialogResult.Yes)
+        Assert.Contains("Error transferring Location", texts)
+        Assert.DoesNotContain("Mobile Device Database Has Successfully Been Updated", texts)
+        MakeDevice("CREATE TRIGGER Refused BEFORE INSERT ON Description BEGIN SELECT RAISE(FAIL, 'refused'); END")
+        texts = Answering(Sub() form.btnUpdate.PerformClick(), DialogResult.Yes)
+        form.Close()
+        Assert.Equal("Mobile Device Database Has Successfully Been Updated", texts.Last())
+        ' Every device connection is closed again, that of a refused row too.
+        Assert.DoesNotContain(DeviceDatabase, Directory.GetFiles("/proc/self/fd").Select(Function(fd) Mono.Unix.UnixPath.TryReadLink(fd)))
     End Sub
 
     <Fact>
     Public Sub DownloadCopiesTheDeviceRecordsIntoTheOffice()
         AddLocationAndDescription(9501, "download")
         AddItem("D1", "download-1", 9501, False)
+        AddItem("D3", "", 9501, False)
         Dim strColumns As String = "INSERT INTO Item (ItemID, ItemNo, ItemDescriptionCode, ItemSize, ItemLength, ItemNoOfLegs, ItemWWL, ItemLocationCode, ItemCertificateNo, ItemLastTaggedCode, ItemisRepaired, ItemisOutOfService, ItemInitials, ItemBarcode, ItemSerialNo, ItemLastScanned) VALUES "
         MakeDevice(strColumns & "(1, 'D1', 9501, '7', '2', '4', '5', 9501, 'C1', 4, 1, 0, 'AB', 'download-1', 'S1', '2026-12-01')",
                    strColumns & "(2, 'D2', 9502, '3', '2', '4', '5', 9502, 'C2', 1, 0, 0, 'CD', 'download-2', 'S2', '2026-12-02')",
+                   strColumns & "(3, 'D3', 9501, '3', '2', '4', '5', 9501, 'C3', 1, 0, 0, 'EF', '', 'S3', '2026-12-03')",
                    "INSERT INTO Location (LocationCode, LocationDescription) VALUES (9502, 'Yard')",
                    "INSERT INTO Description (DescriptionCode, DescriptionDescription) VALUES (9502, 'Hook')",
                    "INSERT INTO ScannedItems (ScannedItemsItemID) VALUES (2)")
         Dim form As New frmDownload
         form.Show()
+        form.txtOutput.Text = ""
         Assert.Equal({"Download Complete"}, Answering(Sub() form.btnDownload.PerformClick()))
+        ' A stored item with an empty barcode is updated, not added again.
+        Assert.Equal("EF", Office("SELECT ItemInitials FROM Item WHERE ItemNo = 'D3'").Rows.Cast(Of DataRow).Single()(0))
         Dim items As DataTable = Office("SELECT ItemNo, ItemSize, ItemLastTaggedCode, ItemisRepaired FROM Item WHERE ItemBarcode LIKE 'download-%' ORDER BY ItemNo")
         Assert.Equal({"D1", "7", "4", "True", "D2", "3", "1", "False"}, items.Rows.Cast(Of DataRow).SelectMany(Function(r) r.ItemArray).Select(Function(v) CStr(v)))
         Assert.Single(Office("SELECT LocationCode FROM Location WHERE LocationDescription = 'Yard'").Rows)
@@ -224,7 +262,7 @@ Public Class JobTests
         File.Delete(DeviceDatabase)
         Dim texts As List(Of String) = Answering(Sub() form.btnDownload.PerformClick())
         form.Close()
-        Assert.True(texts.Count > 1)
+        Assert.Contains("Error Copying Items", texts)
         Assert.Equal("Download Complete", texts.Last())
     End Sub
 

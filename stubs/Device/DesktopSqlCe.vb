@@ -95,7 +95,7 @@ Namespace Primeworks.DesktopSqlCe
         ' Reads the names of the database's tables.
         Public Sub LoadSchema()
             tables.Clear()
-            Using reader As SqliteDataReader = objConnection.CreateCommand("SELECT name FROM sqlite_master WHERE type = 'table'").ExecuteReader()
+            Using cmd As SqliteCommand = objConnection.CreateCommand("SELECT name FROM sqlite_master WHERE type = 'table'"), reader As SqliteDataReader = cmd.ExecuteReader()
                 While reader.Read()
                     tables.Add(reader.GetString(0))
                 End While
@@ -119,7 +119,9 @@ Namespace Primeworks.DesktopSqlCe
 
         Public Function ExecuteNonQuery() As Integer
             Try
-                Return Connection.CreateCommand(CommandText).ExecuteNonQuery()
+                Using cmd As SqliteCommand = Connection.CreateCommand(CommandText)
+                    Return cmd.ExecuteNonQuery()
+                End Using
             Catch ex As SqliteException
                 Throw New SqlCeException(ex.Message)
             End Try
@@ -127,7 +129,9 @@ Namespace Primeworks.DesktopSqlCe
 
         Public Function ExecuteScalar() As Object
             Try
-                Return Connection.CreateCommand(CommandText).ExecuteScalar()
+                Using cmd As SqliteCommand = Connection.CreateCommand(CommandText)
+                    Return cmd.ExecuteScalar()
+                End Using
             Catch ex As SqliteException
                 Throw New SqlCeException(ex.Message)
             End Try
@@ -145,7 +149,9 @@ Namespace Primeworks.DesktopSqlCe
 
         Public Function Fill(ByVal ds As DataSet, ByVal strTable As String) As Integer
             Try
-                Return New SqliteDataAdapter(objConnection.CreateCommand(strSql)).Fill(ds, strTable)
+                Using cmd As SqliteCommand = objConnection.CreateCommand(strSql)
+                    Return New SqliteDataAdapter(cmd).Fill(ds, strTable)
+                End Using
             Catch ex As SqliteException
                 Throw New SqlCeException(ex.Message)
             End Try

@@ -151,7 +151,7 @@ Public Class frmDownload
         ' InsertLocation receives only the LocationCode and LocationDescription columns.
         strSQL = "SELECT LocationCode,LocationDescription from Location"
         dsExport = SQLCEReturnDataSet(strSQL, "Location")
-        InsertLocation(dsExport)
+        If Not InsertLocation(dsExport) Then MessageBox.Show("Error Copying Locations")
     End Sub
 
     Private Sub ExportDescriptions()

@@ -21,6 +21,8 @@ Public Class ProgramFixture
             Directory.CreateDirectory(Path.GetDirectoryName(target))
             File.Copy(strFile, target)
         Next
+        ' The settings of a first start, whatever an earlier start wrote to the output folder.
+        File.Copy(Path.Combine(SourceFolder, "src", "App.config"), Path.Combine(ProgramFolder, "AssetManagementSystem.exe.config"), True)
         Program = StartProgram()
         Dim waited As Stopwatch = Stopwatch.StartNew()
         While ProgramSetting("DataBaseCreated") <> "1" AndAlso waited.Elapsed.TotalSeconds < 60

@@ -263,6 +263,7 @@ Public Class JobTests
         Dim texts As List(Of String) = Answering(Sub() form.btnDownload.PerformClick())
         form.Close()
         Assert.Contains("Error Copying Items", texts)
+        Assert.Contains("Error Copying Locations", texts)
         Assert.Equal("Download Complete", texts.Last())
     End Sub
 

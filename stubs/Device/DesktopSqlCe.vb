@@ -72,6 +72,17 @@ Namespace Primeworks.DesktopSqlCe
         Friend Function CreateCommand(ByVal strSql As String) As SqliteCommand
             Return New SqliteCommand(strSql, OpenSqlite())
         End Function
+
+        ' Runs work on a command for strSql, disposed after it, with SQLite's errors as SqlCeException.
+        Friend Function Run(Of T)(ByVal strSql As String, ByVal work As Func(Of SqliteCommand, T)) As T
+            Try
+                Using cmd As SqliteCommand = CreateCommand(strSql)
+                    Return work(cmd)
+                End Using
+            Catch ex As SqliteException
+                Throw New SqlCeException(ex.Message)
+            End Try
+        End Function
     End Class
 
     Public Class SqlCeDatabase
@@ -118,23 +129,11 @@ Namespace Primeworks.DesktopSqlCe
         Public Connection As SqlCeConnection
 
         Public Function ExecuteNonQuery() As Integer
-            Try
-                Using cmd As SqliteCommand = Connection.CreateCommand(CommandText)
-                    Return cmd.ExecuteNonQuery()
-                End Using
-            Catch ex As SqliteException
-                Throw New SqlCeException(ex.Message)
-            End Try
+            Return Connection.Run(CommandText, Function(cmd) cmd.ExecuteNonQuery())
         End Function
 
         Public Function ExecuteScalar() As Object
-            Try
-                Using cmd As SqliteCommand = Connection.CreateCommand(CommandText)
-                    Return cmd.ExecuteScalar()
-                End Using
-            Catch ex As SqliteException
-                Throw New SqlCeException(ex.Message)
-            End Try
+            Return Connection.Run(CommandText, Function(cmd) cmd.ExecuteScalar())
         End Function
     End Class
 
@@ -148,13 +147,7 @@ Namespace Primeworks.DesktopSqlCe
         End Sub
 
         Public Function Fill(ByVal ds As DataSet, ByVal strTable As String) As Integer
-            Try
-                Using cmd As SqliteCommand = objConnection.CreateCommand(strSql)
-                    Return New SqliteDataAdapter(cmd).Fill(ds, strTable)
-                End Using
-            Catch ex As SqliteException
-                Throw New SqlCeException(ex.Message)
-            End Try
+            Return objConnection.Run(strSql, Function(cmd) New SqliteDataAdapter(cmd).Fill(ds, strTable))
         End Function
     End Class
 

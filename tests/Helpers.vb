@@ -28,7 +28,7 @@ Public Class ProgramFixture
         While ProgramSetting("DataBaseCreated") <> "1" AndAlso waited.Elapsed.TotalSeconds < 60
             Threading.Thread.Sleep(200)
         End While
-        CallPrivate("ConfigurationSetttings")
+        CallPrivate("ReadConfigurationSettings")
         x_Activesync = x_rapi.ActiveSync
         x_rapi.Connect()
     End Sub
@@ -72,7 +72,7 @@ Public Module Helpers
 
     ' A Private Sub of mdlMain, called as its menu or icon event calls it.
     Public Sub CallPrivate(ByVal strName As String)
-        Dim args() As Object = If(strName = "ConfigurationSetttings", New Object() {}, New Object() {Nothing, EventArgs.Empty})
+        Dim args() As Object = If(strName = "ReadConfigurationSettings", New Object() {}, New Object() {Nothing, EventArgs.Empty})
         GetType(frmMain).Assembly.GetType("AssetManagementSystem.mdlMain").GetMethod(strName, BindingFlags.NonPublic Or BindingFlags.Static).Invoke(Nothing, args)
     End Sub
 

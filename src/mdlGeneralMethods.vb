@@ -9,8 +9,6 @@ Imports System.Configuration
 ''' </summary>
 Module mdlGeneralMethods
 
-    Private sqlceconnitem As Object
-
     '*******************************************************************************************
     '*******************************************************************************************
     Function ReadFromExcel(ByVal strTextFileName As String) As DataSet
@@ -324,9 +322,7 @@ Module mdlGeneralMethods
 
             Dim drDataRow As System.Data.DataRow
             Dim strLocationDescription As String = ""
-            Dim strLocationCode As String = 0
-            Dim tempconn
-            tempconn = Nothing
+            Dim strLocationCode As String = ""
             Dim strSQLQuery = "Delete from Location"
             SQLCEExecuteNonQuery(strSQLQuery)
             For Each drDataRow In dsDataSet.Tables(0).Rows
@@ -357,7 +353,7 @@ Module mdlGeneralMethods
             Dim Sqlcommand As SqlCeCommand = Nothing
             Dim drDataRow As System.Data.DataRow
             Dim strDescriptionDescription As String = ""
-            Dim strDescriptionCode As String = 0
+            Dim strDescriptionCode As String = ""
             Dim tempconn
             tempconn = Nothing
             Dim strSQLQuery = "Delete from Description"

@@ -60,7 +60,7 @@ Module mdlSQLDatabaseMethods
             cn.Open()
             cm = New SqlCommand(sql, cn)
             cm.CommandType = CommandType.Text
-            Dim count As Integer = cm.ExecuteNonQuery()
+            cm.ExecuteNonQuery()
 
         Catch ex As SqlException
             ' Only the message is kept. The SqlException type and its error number do not reach
@@ -87,8 +87,7 @@ Module mdlSQLDatabaseMethods
             cm = New SqlCommand(strQuery, cn)
             ' Returns the first column of the first row, Nothing when there are no rows, or DBNull
             ' when that value is NULL.
-            Dim sid As Object = cm.ExecuteScalar
-            Return sid
+            Return cm.ExecuteScalar
 
         Catch exSql As SqlException
             Throw New Exception(exSql.Message)
@@ -150,8 +149,7 @@ Module mdlSQLDatabaseMethods
 
             ' Execute the query.
             cm.CommandType = CommandType.Text
-            Dim count As Integer = cm.ExecuteNonQuery()
-            Return (count)
+            Return cm.ExecuteNonQuery()
         Catch exSql As SqlException
             Throw New Exception(exSql.Message)
         Finally
@@ -280,8 +278,7 @@ Module mdlSQLDatabaseMethods
 
             ' Execute the query.
             cm.CommandType = CommandType.Text
-            Dim count As Integer = cm.ExecuteNonQuery()
-            Return (count)
+            Return cm.ExecuteNonQuery()
         Catch exSql As SqlException
             Throw New Exception(exSql.Message)
         Finally
@@ -472,42 +469,41 @@ Module mdlSQLDatabaseMethods
     ''' </summary>
     Public Function InsertUpdateItem(ByVal dsDataSet As DataSet) As Boolean
         Try
-            Dim dtDescriptionCode As String
-            Dim dtIsRepaired As Boolean
-            Dim dtIsOutOfService As Boolean
-            Dim dtItemInitials As String
-            Dim dtLastScannedDate As String
+            Dim strDescriptionCode As String
+            Dim boolIsRepaired As Boolean
+            Dim boolIsOutOfService As Boolean
+            Dim strItemInitials As String
+            Dim strLastScannedDate As String
             Dim strItemNo As String
-            Dim objCheckIfExists As Object
+            Dim objCheckIfExists As Object = Nothing
             Dim strCheckIfExists As String = ""
-            objCheckIfExists = Nothing
-            Dim dtSize As String
-            Dim dtLength As String
-            Dim dtNoOfLegs As String
-            Dim dtWWL As String
-            Dim dtLocationCode As String
-            Dim dtCertificate As String
-            Dim dtLastTagged As String
-            Dim dtBarcode As String
-            Dim dtSerialNo As String
+            Dim strSize As String
+            Dim strLength As String
+            Dim strNoOfLegs As String
+            Dim strWWL As String
+            Dim strLocationCode As String
+            Dim strCertificate As String
+            Dim strLastTagged As String
+            Dim strBarcode As String
+            Dim strSerialNo As String
 
             For Each dr As DataRow In dsDataSet.Tables(0).Rows ' define the datarow here
                 ' CStr and CBool throw on a DBNull column. That ends the loop and returns False,
                 ' and rows already written stay written.
-                dtDescriptionCode = CStr(dr.Item("ItemDescriptionCode")) ' fetch the datarows
-                dtSize = CStr(dr.Item("ItemSize"))
-                dtLength = CStr(dr.Item("ItemLength"))
-                dtNoOfLegs = CStr(dr.Item("ItemNoOfLegs"))
-                dtWWL = CStr(dr.Item("ItemWWL"))
-                dtLocationCode = CStr(dr.Item("ItemLocationCode"))
-                dtCertificate = CStr(dr.Item("ItemCertificateNo"))
-                dtLastTagged = CStr(dr.Item("ItemLastTaggedCode"))
-                dtBarcode = CStr(dr.Item("ItemBarcode"))
-                dtSerialNo = CStr(dr.Item("ItemSerialNo"))
-                dtIsRepaired = CBool(dr.Item("ItemIsRepaired"))
-                dtIsOutOfService = CBool(dr.Item("ItemIsOutOfService"))
-                dtItemInitials = CStr(dr.Item("ItemInitials"))
-                dtLastScannedDate = CStr(dr.Item("ItemLastScanned"))
+                strDescriptionCode = CStr(dr.Item("ItemDescriptionCode")) ' fetch the datarows
+                strSize = CStr(dr.Item("ItemSize"))
+                strLength = CStr(dr.Item("ItemLength"))
+                strNoOfLegs = CStr(dr.Item("ItemNoOfLegs"))
+                strWWL = CStr(dr.Item("ItemWWL"))
+                strLocationCode = CStr(dr.Item("ItemLocationCode"))
+                strCertificate = CStr(dr.Item("ItemCertificateNo"))
+                strLastTagged = CStr(dr.Item("ItemLastTaggedCode"))
+                strBarcode = CStr(dr.Item("ItemBarcode"))
+                strSerialNo = CStr(dr.Item("ItemSerialNo"))
+                boolIsRepaired = CBool(dr.Item("ItemIsRepaired"))
+                boolIsOutOfService = CBool(dr.Item("ItemIsOutOfService"))
+                strItemInitials = CStr(dr.Item("ItemInitials"))
+                strLastScannedDate = CStr(dr.Item("ItemLastScanned"))
                 strItemNo = CStr(dr.Item("ItemNo"))
                 ' Existence is checked by ItemNo, the same key UpdateItem uses, so a changed
                 ' barcode updates the row instead of adding a new one.
@@ -516,9 +512,9 @@ Module mdlSQLDatabaseMethods
                 objCheckIfExists = ExecuteParameterizedReader(strCheckIfExists, CreateParameter("@ItemNo", strItemNo))
                 ' No matching ItemNo means insert. A match means update.
                 If objCheckIfExists Is Nothing Then
-                    InsertIntoItem(strItemNo, dtDescriptionCode, dtSize, dtLength, dtNoOfLegs, dtWWL, dtLocationCode, dtCertificate, dtLastTagged, dtBarcode, dtSerialNo, dtIsRepaired, dtIsOutOfService, dtItemInitials, dtLastScannedDate)
+                    InsertIntoItem(strItemNo, strDescriptionCode, strSize, strLength, strNoOfLegs, strWWL, strLocationCode, strCertificate, strLastTagged, strBarcode, strSerialNo, boolIsRepaired, boolIsOutOfService, strItemInitials, strLastScannedDate)
                 Else
-                    UpdateItem(strItemNo, dtDescriptionCode, dtSize, dtLength, dtNoOfLegs, dtWWL, dtLocationCode, dtCertificate, dtLastTagged, dtBarcode, dtSerialNo, dtIsRepaired, dtIsOutOfService, dtItemInitials, dtLastScannedDate)
+                    UpdateItem(strItemNo, strDescriptionCode, strSize, strLength, strNoOfLegs, strWWL, strLocationCode, strCertificate, strLastTagged, strBarcode, strSerialNo, boolIsRepaired, boolIsOutOfService, strItemInitials, strLastScannedDate)
                 End If
             Next
             Return True

@@ -56,7 +56,7 @@ Public Class frmDescription
                 ' Add Description to the database
 
                 ' Concatenate the prefix and suffix to get the new item number
-                strNewItemNumber = CStr(ConfigurationManager.AppSettings("ItemNoPrefix")) & ReadAppSetting("ItemNoSuffix")
+                strNewItemNumber = ConfigurationManager.AppSettings("ItemNoPrefix") & ReadAppSetting("ItemNoSuffix")
                 ' The new code is the prefix text followed by the suffix, e.g. prefix "IT" and
                 ' suffix "7" give "IT7"; the suffix then becomes 8 for the next insert. A suffix
                 ' that is not numeric throws here, before anything is inserted.

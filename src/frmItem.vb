@@ -52,7 +52,6 @@ Public Class frmItem
         sql = "Select LastTaggedCode, LastTaggedDescription from LastTagged"
 
         ds = ReturnDataset(sql, "LastTagged")
-        dt = New DataTable
         dt = ds.Tables(0)
 
         Me.cboLastTagged.DataSource = dt
@@ -72,7 +71,6 @@ Public Class frmItem
         sql = "Select DescriptionCode, DescriptionDescription from Description ORDER BY DescriptionDescription ASC"
 
         ds = ReturnDataset(sql, "Description")
-        dt = New DataTable
         dt = ds.Tables(0)
 
         Me.cboDescription.DataSource = dt
@@ -90,7 +88,6 @@ Public Class frmItem
         sql = "Select LocationCode, LocationDescription from Location ORDER BY LocationDescription ASC"
 
         ds = ReturnDataset(sql, "Locations")
-        dt = New DataTable
         dt = ds.Tables(0)
 
         Me.cboLocation.DataSource = dt
@@ -102,10 +99,10 @@ Public Class frmItem
 
     Private Function SaveItem() As Boolean
         Dim success As Boolean = False
-        Dim item As Object
+        Dim item As Object = Nothing
         Dim itemBarcode As String = Me.txtBarcode.Text
         Dim itemCertificateNo As String = Me.txtCertificateNo.Text
-        Dim itemCertExpiryDate As String
+        Dim itemLastScannedDate As String
         ' SelectedValue is the description's Integer code. btnSave_Click has already confirmed that a
         ' description is selected before this runs.
         Dim itemDescriptionCode As String = CStr(Me.cboDescription.SelectedValue).Trim
@@ -126,12 +123,10 @@ Public Class frmItem
 
         itemLocationCode = Me.cboLocation.SelectedValue
         itemLastTaggedCode = Me.cboLastTagged.SelectedValue
-        itemCertExpiryDate = Me.txtDate.Text
+        itemLastScannedDate = Me.txtDate.Text
         itemInitials = Me.txtInitials.Text
         itemIsRepaired = Me.ckbRepair.Checked
         itemIsOutOfService = Me.ckbOutOfService.Checked
-
-        item = Nothing
 
 
         ' Doubling each quote keeps a barcode inside the SQL literal. O'Neil becomes 'O''Neil'.
@@ -156,15 +151,15 @@ Public Class frmItem
             ' on it, not on a new prefix and suffix number.
             itemNo = CStr(item)
             success = UpdateItem(itemNo, itemDescriptionCode, itemSize, itemLength, itemNoOfLegs, itemWLL, itemLocationCode, itemCertificateNo, itemLastTaggedCode,
-                                    itemBarcode, itemSerialNo, itemIsRepaired, itemIsOutOfService, itemInitials, itemCertExpiryDate)
+                                    itemBarcode, itemSerialNo, itemIsRepaired, itemIsOutOfService, itemInitials, itemLastScannedDate)
         Else
             success = InsertIntoItem(itemNo, itemDescriptionCode, itemSize, itemLength, itemNoOfLegs, itemWLL, itemLocationCode, itemCertificateNo, itemLastTaggedCode,
-                                    itemBarcode, itemSerialNo, itemIsRepaired, itemIsOutOfService, itemInitials, itemCertExpiryDate)
+                                    itemBarcode, itemSerialNo, itemIsRepaired, itemIsOutOfService, itemInitials, itemLastScannedDate)
             ' Runs whether or not the insert succeeded. CInt throws if the suffix setting is not
             ' numeric. Suffix "7" becomes "8".
-            Dim ItemNoSuff As Integer = CInt(ReadAppSetting("ItemNoSuffix"))
-            ItemNoSuff += 1
-            WriteAppSetting("ItemNoSuffix", CStr(ItemNoSuff))
+            Dim intItemNoSuffix As Integer = CInt(ReadAppSetting("ItemNoSuffix"))
+            intItemNoSuffix += 1
+            WriteAppSetting("ItemNoSuffix", CStr(intItemNoSuffix))
 
         End If
 
@@ -174,7 +169,6 @@ Public Class frmItem
     Private Sub btnEdit_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnEdit.Click
         Dim exists As Boolean
         Dim ds As DataSet = Nothing
-        exists = False
 
         exists = CheckIfExists(txtBarcode.Text.Trim)
         If exists Then

@@ -14,34 +14,34 @@ Public Class frmLocation
     Private Sub btnSave_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnSave.Click
         Try
             Dim strQuery As String
-            Dim strID As Object
+            Dim objID As Object
             Dim strInsertQuery As String
 
             ' Single quotes are doubled so a name like Store's Room is sent as 'Store''s Room' and
             ' stays one SQL literal.
             strQuery = "SELECT LocationID FROM Location WHERE LocationDescription = '" & Me.txtLocation.Text.Trim.Replace("'", "''") & "'"
-            strID = mdlSQLDatabaseMethods.ExecuteReader(strQuery)
+            objID = mdlSQLDatabaseMethods.ExecuteReader(strQuery)
 
             ' Nothing is taken to mean no location has this description, so a new row is inserted;
             ' otherwise the existing row is updated.
-            If strID Is Nothing Then
+            If objID Is Nothing Then
                 ' The code is the prefix followed by the current suffix, e.g. LOC and 7 give LOC7.
-                Dim strItemNoPrefix As String = System.Configuration.ConfigurationManager.AppSettings("ItemNoPrefix") & ReadAppSetting("ItemNoSuffix")
+                Dim strLocationCode As String = System.Configuration.ConfigurationManager.AppSettings("ItemNoPrefix") & ReadAppSetting("ItemNoSuffix")
                 ' A non-numeric suffix setting throws here, before any insert, and the save error
                 ' is shown.
-                Dim strItemNoSuffix As Integer = CInt(ReadAppSetting("ItemNoSuffix"))
+                Dim intItemNoSuffix As Integer = CInt(ReadAppSetting("ItemNoSuffix"))
 
-                strInsertQuery = "INSERT INTO Location (LocationDescription,LocationCode) VALUES ('" & Me.txtLocation.Text.Trim.Replace("'", "''") & "','" & strItemNoPrefix & "')"
+                strInsertQuery = "INSERT INTO Location (LocationDescription,LocationCode) VALUES ('" & Me.txtLocation.Text.Trim.Replace("'", "''") & "','" & strLocationCode & "')"
 
                 mdlSQLDatabaseMethods.ExecuteNonQuery(strInsertQuery)
                 ' Raised only after the insert returns, so a failed insert does not use up a
                 ' suffix.
-                strItemNoSuffix = strItemNoSuffix + 1
-                WriteAppSetting("ItemNoSuffix", CStr(strItemNoSuffix))
+                intItemNoSuffix = intItemNoSuffix + 1
+                WriteAppSetting("ItemNoSuffix", CStr(intItemNoSuffix))
             Else
                 Dim strUpdateQuery As String
 
-                strUpdateQuery = "UPDATE Location SET LocationDescription ='" & Me.txtLocation.Text.Trim.Replace("'", "''") & "' WHERE LocationID =" & CInt(strID)
+                strUpdateQuery = "UPDATE Location SET LocationDescription ='" & Me.txtLocation.Text.Trim.Replace("'", "''") & "' WHERE LocationID =" & CInt(objID)
 
                 mdlSQLDatabaseMethods.ExecuteNonQuery(strUpdateQuery)
             End If
@@ -57,16 +57,16 @@ Public Class frmLocation
     Private Sub btnDelete_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnDelete.Click
         Dim strQuery As String
         Dim strDeleteQuery As String
-        Dim strID As Object
+        Dim objID As Object
 
         strQuery = "SELECT LocationDescription FROM Location WHERE LocationDescription = '" & Me.txtLocation.Text.Trim.Replace("'", "''") & "'"
         ' Removes every row with this description, not just one.
         strDeleteQuery = "DELETE FROM Location WHERE LocationDescription = '" & Me.txtLocation.Text.Trim.Replace("'", "''") & "'"
 
-        strID = mdlSQLDatabaseMethods.ExecuteReader(strQuery)
+        objID = mdlSQLDatabaseMethods.ExecuteReader(strQuery)
         Dim intItemDeleted As Integer
 
-        If strID Is Nothing Then
+        If objID Is Nothing Then
             MessageBox.Show("Please select an Item to Delete")
         Else
             intItemDeleted = mdlSQLDatabaseMethods.ExecuteNonQuery(strDeleteQuery)
@@ -97,10 +97,10 @@ Public Class frmLocation
     Private Sub dgLocation_CellContentClick(ByVal sender As System.Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs) Handles dgLocation.CellContentClick
         Try
             intIndex = dgLocation.CurrentRow.Index
-            Dim strQuery As String = ""
+            Dim strLocation As String = ""
             If intIndex = -1 Then Exit Sub
-            strQuery = dgLocation.Item(0, intIndex).Value.ToString()
-            txtLocation.Text = strQuery
+            strLocation = dgLocation.Item(0, intIndex).Value.ToString()
+            txtLocation.Text = strLocation
         Catch ex As Exception
             Throw New Exception(ex.Message)
         End Try

@@ -1,9 +1,6 @@
-Imports System.Data.SqlServerCe
-Imports System.Data
-Imports Infragistics.Excel
 Public Class frmReport
     Public dsDataSet As DataSet = Nothing
-    Public intLocationCode As String = ""
+    Public strLocationCode As String = ""
 
     Private Sub btnSearch_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
         PopulateGrid()
@@ -16,7 +13,7 @@ Public Class frmReport
 
     Private Sub btnSave_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnSave.Click
         Dim FolderBrowserDialog1 As New System.Windows.Forms.FolderBrowserDialog
-        Dim strFileName As String = ""
+        Dim strFolder As String = ""
         FolderBrowserDialog1.Reset()
         ' Set the root folder to the user's documents.
         FolderBrowserDialog1.RootFolder = Environment.SpecialFolder.Personal
@@ -24,11 +21,11 @@ Public Class frmReport
         FolderBrowserDialog1.ShowNewFolderButton = True
         ' Display the FolderBrowserDialog
         If FolderBrowserDialog1.ShowDialog() = Windows.Forms.DialogResult.OK Then
-            strFileName = FolderBrowserDialog1.SelectedPath
+            strFolder = FolderBrowserDialog1.SelectedPath
             ' The name is year and month with no zero padding, so March gives "-3.xls", and every
             ' save in the same month uses the same file name in that folder.
             ' Out-of-service items are removed only once the report that lists them is written.
-            If ExcelExport(strFileName & "\" & Date.Now.Year.ToString & "-" & Date.Now.Month.ToString & ".xls", dsDataSet) Then mdlSQLDatabaseMethods.RemoveDisposed()
+            If ExcelExport(strFolder & "\" & Date.Now.Year.ToString & "-" & Date.Now.Month.ToString & ".xls", dsDataSet) Then mdlSQLDatabaseMethods.RemoveDisposed()
         End If
 
     End Sub

@@ -25,7 +25,12 @@ Public Class ProgramFixture
         File.Copy(Path.Combine(SourceFolder, "src", "App.config"), Path.Combine(ProgramFolder, "AssetManagementSystem.exe.config"), True)
         Program = StartProgram()
         Dim waited As Stopwatch = Stopwatch.StartNew()
-        While ProgramSetting("DataBaseCreated") <> "1" AndAlso waited.Elapsed.TotalSeconds < 60
+        While waited.Elapsed.TotalSeconds < 60
+            Try
+                If ProgramSetting("DataBaseCreated") = "1" Then Exit While
+            Catch ex As Xml.XmlException
+                ' Read while the program was rewriting the file.
+            End Try
             Threading.Thread.Sleep(200)
         End While
         CallPrivate("ReadConfigurationSettings")

@@ -175,17 +175,15 @@ Namespace Primeworks.DesktopSqlCe
                 For i As Integer = 0 To reader.FieldCount - 1
                     names.Add(reader.GetName(i))
                 Next
+                Dim strInsert As String = "INSERT INTO [" & strTable & "] ([" & String.Join("],[", names) & "]) VALUES (@p" & String.Join(",@p", Enumerable.Range(0, names.Count)) & ")"
                 While reader.Read()
-                    Using cmd As SqliteCommand = connection.CreateCommand("INSERT INTO [" & strTable & "] ([" & String.Join("],[", names) & "]) VALUES (@p" & String.Join(",@p", Enumerable.Range(0, names.Count)) & ")")
-                        For i As Integer = 0 To reader.FieldCount - 1
-                            cmd.Parameters.AddWithValue("@p" & i, reader.GetValue(i))
-                        Next
-                        Try
-                            cmd.ExecuteNonQuery()
-                        Catch ex As SqliteException
-                            Throw New SqlCeException(ex.Message)
-                        End Try
-                    End Using
+                    connection.Run(strInsert,
+                        Function(cmd)
+                            For i As Integer = 0 To reader.FieldCount - 1
+                                cmd.Parameters.AddWithValue("@p" & i, reader.GetValue(i))
+                            Next
+                            Return cmd.ExecuteNonQuery()
+                        End Function)
                 End While
                 transaction.Commit()
             End Using
